@@ -155,21 +155,9 @@ Partial Public Class ADForm1
     End Sub
     Private Sub TabPage1_Click(sender As Object, e As EventArgs) Handles TabPage1.Enter
         AcceptButton = btnStart
-        Label1.Visible = False
-        Label12.Visible = False
-        Label16.Visible = False
-        Label17.Visible = False
-        Label18.Visible = False
+        Button3_Click(sender, e)
         CreateMailBoxsToolStripMenuItem.Enabled = True
         EnableAToolStripMenuItem.Enabled = True
-        txtFN.Text = ""
-        txtLN.Text = ""
-        txtI.Text = ""
-        txtB.Text = ""
-        txtR.Text = ""
-        txtULN.Text = ""
-        txtPULN.Text = ""
-        txtDN.Text = ""
         btnLF.Visible = True
     End Sub
     Private Sub TabPage2_Click(sender As Object, e As EventArgs) Handles TabPage2.Enter

@@ -139,7 +139,6 @@ Partial Public Class ADForm1
                     Catch ex As Exception
 
                     End Try
-                    dirsearch.Dispose()
                 Next
             End If
 
@@ -205,8 +204,6 @@ Partial Public Class ADForm1
             If MsgBox("Are you sure you want to do this?", MsgBoxStyle.YesNo, "Are you sure?") = MsgBoxResult.Yes Then
                 SetButtons(False)
                 Dim password As String
-                Dim cryptoFact As New CryptoFactory()
-                Dim m_obj As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
                 For Each index As Object In indexes
                     ' A failure on one user is swallowed and the loop moves on to the next checked
                     ' item.
@@ -241,21 +238,7 @@ Partial Public Class ADForm1
                             ' for change: no password is set and no record file is written.
                             If CheckBox1.Checked = True Then
                                 de.Invoke(("SetPassword"), New Object() {password})
-                                ' AppendText would add to an older record, so the old file is
-                                ' removed first and the record keeps only the latest password.
-                                If File.Exists(StartupPath & "\database\" & Encrypt(username)) = True Then
-                                    File.Delete(StartupPath & "\database\" & Encrypt(username))
-                                End If
-                                Dim sw As TextWriter = File.AppendText(StartupPath & "\database\" & Encrypt(username))
-                                ' decrypt reads one encrypted value per line, so every record line
-                                ' is encrypted and written on its own.
-                                sw.WriteLine(m_obj.Encrypt("************************************************************"))
-                                sw.WriteLine(m_obj.Encrypt(("Username: " & username & vbNewLine & "Password: " & password)))
-                                sw.WriteLine(m_obj.Encrypt("*Email: " & username & ADForm4.cbUPN.Text))
-                                sw.WriteLine(m_obj.Encrypt(vbNewLine & vbNewLine & vbNewLine & "The password is a temporary logon password and you will be asked" & vbNewLine & "to change upon initial logon."))
-                                sw.WriteLine(m_obj.Encrypt("*Your email could be different based on exchange policies."))
-                                sw.Flush()
-                                sw.Close()
+                                WriteRecord(username, password)
                             End If
                             de.CommitChanges()
                         End If
@@ -274,6 +257,28 @@ Partial Public Class ADForm1
             Next
         End If
         Button5.Enabled = False
+    End Sub
+
+    ' Writes the encrypted record file of a new password, database\Encrypt(username), for MassReset
+    ' and SpeedAdd alike.
+    Private Sub WriteRecord(ByVal username As String, ByVal password As String)
+        Dim cryptoFact As New CryptoFactory()
+        Dim m_obj As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
+        ' AppendText would add to an older record, so the old file is
+        ' removed first and the record keeps only the latest password.
+        If File.Exists(StartupPath & "\database\" & Encrypt(username)) = True Then
+            File.Delete(StartupPath & "\database\" & Encrypt(username))
+        End If
+        Dim sw As TextWriter = File.AppendText(StartupPath & "\database\" & Encrypt(username))
+        ' decrypt reads one encrypted value per line, so every record line
+        ' is encrypted and written on its own.
+        sw.WriteLine(m_obj.Encrypt("************************************************************"))
+        sw.WriteLine(m_obj.Encrypt(("Username: " & username & vbNewLine & "Password: " & password)))
+        sw.WriteLine(m_obj.Encrypt("*Email: " & username & ADForm4.cbUPN.Text))
+        sw.WriteLine(m_obj.Encrypt(vbNewLine & vbNewLine & vbNewLine & "The password is a temporary logon password and you will be asked" & vbNewLine & "to change upon initial logon."))
+        sw.WriteLine(m_obj.Encrypt("*Your email could be different based on exchange policies."))
+        sw.Flush()
+        sw.Close()
     End Sub
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         ' i runs in step with the For Each, giving the index of the current item.

@@ -3,6 +3,13 @@ Imports System.IO
 Imports System.Security
 Imports System.Security.Cryptography
 Imports System.DirectoryServices
+' What CryptoFactory makes: an encryption of the password records' lines.
+Public Interface ICrypto
+    Function BlockSize() As Integer
+    Function Encrypt(ByVal data As String) As String
+    Function Decrypt(ByVal data As String) As String
+End Interface
+
 Public Class CryptoFactory
 
     Public Sub New()
