@@ -186,7 +186,7 @@ Partial Public Class ADForm1
         Dim changed As Integer = 0
         For Each result As SearchResult In searcher.FindAll
             Dim user As DirectoryEntry = result.GetDirectoryEntry
-            Dim name As String = MakeDisplayName(Array.ConvertAll(New String() {"personalTitle", "givenName", "sn", "initials"}, Function(attribute) user.Properties(attribute).Value & ""))
+            Dim name As String = MakeDisplayName(Array.ConvertAll(New String() {"personalTitle", "givenName", "sn", "initials"}, Function(attribute) CStr(user.Properties(attribute).Value) & ""))
             If name <> "" And name <> user.Properties("displayName").Value & "" Then
                 user.Properties("displayName").Value = name
                 user.CommitChanges()

@@ -139,7 +139,7 @@ Partial Public Class ADForm1
                 Label18.Visible = False
             End If
         Catch ex As Exception
-            If ex.Message.Contains("Object reference not set to an instance of an object.") Then
+            If ex.Message.Contains("Object reference not set to an instance of an object") Then
                 If Label15.Text = "" Then
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & " Currently Selected: Nothing", MsgBoxStyle.Critical)
                 Else

@@ -315,7 +315,7 @@ Partial Public Class ADForm1
                 MassFind(txtFindR.Text)
             End If
         Catch ex As Exception
-            If ex.Message.Contains("Object reference not set to an instance of an object.") Then
+            If ex.Message.Contains("Object reference not set to an instance of an object") Then
                 If Label15.Text = "" Then
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & " Currently Selected: Nothing", MsgBoxStyle.Critical)
                 Else
@@ -388,7 +388,7 @@ Partial Public Class ADForm1
                 getuserinfo(txtSearch.Text, "LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text)
             End If
         Catch ex As Exception
-            If ex.Message.Contains("Object reference not set to an instance of an object.") Then
+            If ex.Message.Contains("Object reference not set to an instance of an object") Then
                 If Label15.Text = "" Then
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & " Currently Selected: Nothing", MsgBoxStyle.Critical)
                 Else
@@ -416,7 +416,7 @@ exitsub:
                 fixgal()
             End If
         Catch ex As Exception
-            If ex.Message.Contains("Object reference not set to an instance of an object.") Then
+            If ex.Message.Contains("Object reference not set to an instance of an object") Then
                 If Label15.Text = "" Then
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & "Currently Selected: Nothing", MsgBoxStyle.Critical)
                 Else

@@ -20,7 +20,7 @@ Public Class ADForm4
            And txtDisplayN.Text = My.Settings.DisplayName Then
 
             'No settings were changed, exit form
-            Me.Hide()
+            Me.Close()
 
         ElseIf MsgBox("Do you want to save these settings?", MsgBoxStyle.YesNo, "Save Settings") = MsgBoxResult.Yes Then
             'Write password character to the settings file to persist the data
@@ -39,7 +39,7 @@ Public Class ADForm4
             RandomPassword.PASSWORD_CHARS_UCASE = My.Settings.UpperCasePassword
             RandomPassword.PASSWORD_CHARS_NUMERIC = My.Settings.NumericPassword
             RandomPassword.PASSWORD_CHARS_SPECIAL = My.Settings.SymbolPassword
-            Me.Hide()
+            Me.Close()
         Else
 
             ' Answering No still applies the values for this session. The generator gets them and
@@ -57,7 +57,7 @@ Public Class ADForm4
             My.Settings.MinPassword = txtMin.Text
             My.Settings.SinglePassword = TextBox1.Text
             My.Settings.DisplayName = txtDisplayN.Text
-            Me.Hide()
+            Me.Close()
         End If
 
     End Sub

@@ -109,9 +109,13 @@ Namespace System.DirectoryServices
                 _schemaClass = Nothing
             End If
             If target Is Nothing Then Throw LdifDirectory.NoSuchObject()
+            ' Setting an attribute the entry has keeps the spelling of its name.
             For Each name As String In _changed
-                target.Attributes.Remove(name)
-                If _entry.Attributes(name).Count > 0 Then target.Attributes(name) = New List(Of Object)(_entry.Attributes(name))
+                If _entry.Attributes(name).Count = 0 Then
+                    target.Attributes.Remove(name)
+                Else
+                    target.Attributes(name) = New List(Of Object)(_entry.Attributes(name))
+                End If
             Next
             _changed.Clear()
             directory.Write()
