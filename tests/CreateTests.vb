@@ -1,21 +1,12 @@
 Public Class CreateTests
     Const JohnDoe As String = "CN=Doe SGT John Q (S-6)," & Session.Alpha
 
-    Private Shared Sub Type(ByVal form As ADForm1, ByVal first As String, ByVal initial As String, ByVal last As String, ByVal rank As String, ByVal billet As String)
-        form.tbBatch.SelectedTab = form.TabPage2
-        form.txtFN.Text = first
-        form.txtI.Text = initial
-        form.txtLN.Text = last
-        form.txtR.Text = rank
-        form.txtB.Text = billet
-    End Sub
-
     <Fact>
     Public Sub CreateMakesTheUserWithAPasswordAndItsRecord()
         Using session As New Session()
             Dim form As ADForm1 = session.Form
             session.SelectNode(Session.Alpha)
-            Type(form, "John", "Q", "Doe", "SGT", "S-6")
+            session.Type("John", "Q", "Doe", "SGT", "S-6")
             Assert.Equal({"john.doe", "john.doe", "Doe SGT John Q (S-6)"}, {form.txtULN.Text, form.txtPULN.Text, form.txtDN.Text})
             session.Answer(Sub() form.Button2.PerformClick(), "OK")
             Assert.Equal("The user Doe SGT John Q (S-6) has been created.", session.Shown.Last)
@@ -39,7 +30,7 @@ Public Class CreateTests
     Public Sub CreateChecksTheNodeAndTheFieldsAndClearEmptiesThem()
         Using session As New Session()
             Dim form As ADForm1 = session.Form
-            Type(form, "John", "", "Doe", "", "")
+            session.Type("John", "", "Doe", "", "")
             session.Answer(Sub() form.Button2.PerformClick(), "OK")
             Assert.StartsWith("Select a valid class Organizational-Unit, Container, or Domain-DNS", session.Shown.Last)
             session.SelectNode(Session.Alpha)

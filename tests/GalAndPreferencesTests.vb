@@ -50,9 +50,7 @@ Public Class GalAndPreferencesTests
                 settings.Reload()
                 Assert.Equal("8|8", settings.MinPassword & "|" & settings.MaxPassword)
                 session.SelectNode(Session.Bravo)
-                form.tbBatch.SelectedTab = form.TabPage2
-                form.txtFN.Text = "Pat"
-                form.txtLN.Text = "Lee"
+                session.Type("Pat", "", "Lee", "", "")
                 session.Answer(Sub() form.Button2.PerformClick(), "OK")
                 Dim password As String = session.Attr("CN=" & form.txtDN.Text & "," & Session.Bravo, "unicodePwd")
                 Assert.Equal(8, password.Length)
@@ -86,9 +84,7 @@ Public Class GalAndPreferencesTests
                                                End Sub), "No")
             Try
                 session.SelectNode(Session.Bravo)
-                form.tbBatch.SelectedTab = form.TabPage2
-                form.txtFN.Text = "Pat"
-                form.txtLN.Text = "Lee"
+                session.Type("Pat", "", "Lee", "", "")
                 session.Answer(Sub() form.Button2.PerformClick(), "OK")
                 Assert.Equal("Start!Here2026", session.Attr("CN=" & form.txtDN.Text & "," & Session.Bravo, "unicodePwd"))
             Finally

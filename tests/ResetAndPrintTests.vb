@@ -88,9 +88,7 @@ Public Class ResetAndPrintTests
             Assert.True(form.cbMailStore.Visible)
             Assert.Equal(Store, Global.ADPG.My.MySettings.Default.MailStore)
             session.SelectNode(Session.Bravo)
-            form.tbBatch.SelectedTab = form.TabPage2
-            form.txtFN.Text = "Pat"
-            form.txtLN.Text = "Lee"
+            session.Type("Pat", "", "Lee", "", "")
             form.txtDN.Text = "Lee Pat"
             session.Answer(Sub() form.Button2.PerformClick(), "OK")
             Assert.Equal(Store & "|pat.lee", session.Attr("CN=Lee Pat," & Session.Bravo, "homeMDB") & "|" & session.Attr("CN=Lee Pat," & Session.Bravo, "mailNickname"))

@@ -73,6 +73,16 @@ Friend Class Session
         Assert.True(pending.Count = 0, "Not asked for: " & String.Join(", ", pending) & "; shown: " & String.Join(" / ", Shown))
     End Sub
 
+    ''' <summary>Types a user into the Single User tab.</summary>
+    Friend Sub Type(ByVal first As String, ByVal initial As String, ByVal last As String, ByVal rank As String, ByVal billet As String)
+        Form.tbBatch.SelectedTab = Form.TabPage2
+        Form.txtFN.Text = first
+        Form.txtI.Text = initial
+        Form.txtLN.Text = last
+        Form.txtR.Text = rank
+        Form.txtB.Text = billet
+    End Sub
+
     Friend Sub SelectNode(ByVal dn As String)
         Dim nodes As New Stack(Of TreeNode)(Form.AdTV1.Nodes.Cast(Of TreeNode))
         While nodes.Count > 0
