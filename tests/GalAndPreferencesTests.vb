@@ -111,3 +111,19 @@ Public Class GalAndPreferencesTests
         End Using
     End Sub
 End Class
+
+Public Class RandomPasswordTests
+
+    <Fact>
+    Public Sub EachPasswordFitsTheLengthsAndHoldsEveryCharacterSet()
+        Dim lengths As New HashSet(Of Integer)
+        For i As Integer = 1 To 200
+            Dim password As String = RandomPassword.Generate(4, 6)
+            lengths.Add(password.Length)
+            For Each characters In {RandomPassword.PASSWORD_CHARS_LCASE, RandomPassword.PASSWORD_CHARS_UCASE, RandomPassword.PASSWORD_CHARS_NUMERIC, RandomPassword.PASSWORD_CHARS_SPECIAL}
+                Assert.True(password.IndexOfAny(characters.ToCharArray) >= 0, password)
+            Next
+        Next
+        Assert.Equal({4, 5, 6}, lengths.OrderBy(Function(n) n))
+    End Sub
+End Class
