@@ -226,9 +226,10 @@ Namespace System.DirectoryServices
             If _disposed Then Throw New ObjectDisposedException(GetType(DirectorySearcher).Name)
             Dim directory As LdifDirectory = _root.Bind()
             Dim baseDn As String = _root.DistinguishedName
+            Dim configurationDn As String = directory.RootDse.First("configurationNamingContext")
             Dim results As New SearchResultCollection
             For Each entry As LdifEntry In directory.Entries
-                If Not directory.InScope(entry.Dn, baseDn, SearchScope) OrElse Not LdapFilter.Matches(Filter, entry) Then Continue For
+                If Not directory.InScope(entry.Dn, baseDn, SearchScope, configurationDn) OrElse Not LdapFilter.Matches(Filter, entry) Then Continue For
                 Dim properties As New ResultPropertyCollection
                 Dim names As IEnumerable(Of String) = If(PropertiesToLoad.Count = 0, entry.Attributes.Keys.Concat({"distinguishedName"}), PropertiesToLoad.Cast(Of String))
                 For Each name As String In names

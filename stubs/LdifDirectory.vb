@@ -96,8 +96,9 @@ Namespace System.DirectoryServices
             Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
         End Function
 
-        Friend Function InScope(ByVal dn As String, ByVal baseDn As String, ByVal scope As SearchScope) As Boolean
-            Dim config As String = "," & RootDse.First("configurationNamingContext")
+        ' configurationDn is RootDse's configurationNamingContext, worked out once for a whole search.
+        Friend Function InScope(ByVal dn As String, ByVal baseDn As String, ByVal scope As SearchScope, ByVal configurationDn As String) As Boolean
+            Dim config As String = "," & configurationDn
             If scope = SearchScope.Base OrElse dn.Equals(baseDn, StringComparison.OrdinalIgnoreCase) Then Return dn.Equals(baseDn, StringComparison.OrdinalIgnoreCase) AndAlso scope <> SearchScope.OneLevel
             If Not dn.EndsWith("," & baseDn, StringComparison.OrdinalIgnoreCase) Then Return False
             ' The configuration partition is a naming context of its own, not part of the domain's.
