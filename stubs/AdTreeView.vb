@@ -26,6 +26,8 @@ Namespace Cjwdev.ActiveDirectory
         ''' </summary>
         Public Function LoadTree() As Boolean
             Nodes.Clear()
+            ' Under Mono the selected node outlives Nodes.Clear(): a tree loaded anew has none.
+            MyBase.SelectedNode = Nothing
             Try
                 Dim rootDn As String = New DirectoryEntry("LDAP://RootDSE", UserName, Password, AuthenticationTypes.Secure).Properties("defaultNamingContext").Value.ToString
                 Dim searcher As New DirectorySearcher(New DirectoryEntry("LDAP://" & rootDn, UserName, Password, AuthenticationTypes.Secure),

@@ -29,6 +29,14 @@ Public Class LogOnTests
             Assert.Equal("Log On ", form.LogOnToolStripMenuItem.Text)
             Assert.False(form.AdTV1.Visible Or form.tbBatch.Visible Or form.ActionsToolStripMenuItem.Enabled Or form.Button2.Enabled)
             Assert.Equal("", form.Label15.Text)
+
+            ' Logged on again, the tree is new: no node is selected and Create writes nothing.
+            session.Answer(Sub() form.LogOnToolStripMenuItem.PerformClick(), Session.LogOnAs("Administrator", "Adm1n!Pass"))
+            Dim directory As String = File.ReadAllText(session.Directory)
+            session.Type("Amy", "", "Lee", "", "")
+            session.Answer(Sub() form.Button2.PerformClick(), "OK")
+            Assert.StartsWith("Select a valid class Organizational-Unit, Container, or Domain-DNS", session.Shown.Last)
+            Assert.Equal(directory, File.ReadAllText(session.Directory))
         End Using
     End Sub
 
