@@ -275,11 +275,11 @@ Partial Public Class ADForm1
     Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
         Dim itmcheck As ListView.CheckedIndexCollection = ListView2.CheckedIndices
         Dim searchDE As SearchResult
-        Dim deSearch As New DirectorySearcher(New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure))
         If Not itmcheck.Count > 0 Then
             MsgBox("No item(s) have been selected to print.", MsgBoxStyle.Information)
         Else
             SetButtons(False)
+            Dim deSearch As New DirectorySearcher(New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure))
             For Each item In itmcheck
                 Try
                     If CheckBox2.Checked = True Then
@@ -308,8 +308,8 @@ Partial Public Class ADForm1
                 End If
                 ListView2.Items(item).Checked = False
             Next
+            deSearch.Dispose()
         End If
-        deSearch.Dispose()
         SetButtons(True)
     End Sub
     Private Sub pd_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)

@@ -46,6 +46,9 @@ Public Class ResetAndPrintTests
     Public Sub PrintFindsWaitingRecordsAndEnablesTheAccounts()
         Using session As New Session()
             Dim form As ADForm1 = session.Form
+            form.tbBatch.SelectedTab = form.TabPage5
+            session.Answer(Sub() form.Button1.PerformClick(), "OK")
+            Assert.Equal("No item(s) have been selected to print.", session.Shown.Last)
             session.SelectNode(Session.Alpha)
             form.tbBatch.SelectedTab = form.TabPage4
             form.Button6.PerformClick()
