@@ -93,11 +93,13 @@ Friend Class Session
         Throw New ArgumentException(dn)
     End Sub
 
-    ''' <summary>An attribute's values in the directory file, joined with "|"; "" when it has none.</summary>
+    ''' <summary>An attribute's values in the directory file, joined with "|"; "" when it has none. A
+    ''' value the file holds in base64 (after "::", as a password that starts with ":") is decoded.</summary>
     Friend Function Attr(ByVal dn As String, ByVal name As String) As String
         Dim block As String = File.ReadAllText(Directory).Split({vbLf & vbLf}, StringSplitOptions.None).FirstOrDefault(Function(b) b.StartsWith("dn: " & dn & vbLf))
         If block Is Nothing Then Return Nothing
-        Return String.Join("|", block.Split(CChar(vbLf)).Where(Function(l) l.StartsWith(name & ": ", StringComparison.OrdinalIgnoreCase)).Select(Function(l) l.Substring(name.Length + 2)))
+        Return String.Join("|", block.Split(CChar(vbLf)).Where(Function(l) l.StartsWith(name & ":", StringComparison.OrdinalIgnoreCase)).Select(
+            Function(l) If(l.StartsWith(name & "::", StringComparison.OrdinalIgnoreCase), Text.Encoding.UTF8.GetString(Convert.FromBase64String(l.Substring(name.Length + 3))), l.Substring(name.Length + 2))))
     End Function
 
     Friend Shared Function Records() As String()
