@@ -301,12 +301,14 @@ Partial Public Class ADForm1
                     Finally
                         streamToPrint.Close()
                     End Try
+                    ' Only a printed item is unchecked; one that failed stays checked.
+                    ListView2.Items(item).Checked = False
                 Catch ex As Exception
+                    MsgBox(ListView2.Items(item).Text & ": " & ex.Message, MsgBoxStyle.Critical)
                 End Try
                 If IO.File.Exists(StartupPath & "\database\" & ListView2.Items(item).Tag.ToString & ".decrypt") Then
                     IO.File.Delete(StartupPath & "\database\" & ListView2.Items(item).Tag.ToString & ".decrypt")
                 End If
-                ListView2.Items(item).Checked = False
             Next
             deSearch.Dispose()
         End If

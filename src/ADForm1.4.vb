@@ -363,7 +363,7 @@ Partial Public Class ADForm1
             writer.Close()
             reader.Dispose()
             writer.Dispose()
-            Return MsgBox("The file you are trying to print was encrypted with a different key other than your own.", MsgBoxStyle.Critical)
+            Throw New Exception("The file you are trying to print was encrypted with a different key other than your own.", ex)
         End Try
     End Function
 

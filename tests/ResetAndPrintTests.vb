@@ -60,9 +60,18 @@ Public Class ResetAndPrintTests
             Assert.Equal({"Doe Cpl Richard"}, form.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
             Assert.Equal("Objects Found: 1", form.lblcount2.Text)
             form.btnDselect.PerformClick()
+            ' A record that does not decrypt is told, and its item stays checked.
+            Dim record As String = Path.Combine(Session.Database, form.Encrypt("richard.doe"))
+            Dim saved As Byte() = File.ReadAllBytes(record)
+            File.WriteAllText(record, "x")
+            session.Answer(Sub() form.Button1.PerformClick(), "OK")
+            Assert.Equal("Doe Cpl Richard: The file you are trying to print was encrypted with a different key other than your own.", session.Shown.Last)
+            Assert.True(form.ListView2.Items(0).Checked)
+            File.WriteAllBytes(record, saved)
             form.CheckBox2.Checked = True
             Assert.Equal("514", session.Attr(Richard, "userAccountControl"))
-            form.Button1.PerformClick()
+            ' Printing needs a default printer (see the README).
+            session.Answer(Sub() form.Button1.PerformClick())
             Assert.Equal("512", session.Attr(Richard, "userAccountControl"))
             Assert.Equal({form.Encrypt("richard.doe")}, Session.Records)
             Assert.False(form.ListView2.Items(0).Checked)
