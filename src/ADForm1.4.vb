@@ -205,8 +205,7 @@ Partial Public Class ADForm1
                 SetButtons(False)
                 Dim password As String
                 For Each index As Object In indexes
-                    ' A failure on one user is swallowed and the loop moves on to the next checked
-                    ' item.
+                    ' A failure on one user is told and the loop moves on to the next checked item.
                     Try
                         ' The password is chosen inside the loop, so each checked user gets a
                         ' separate random password unless the fixed single password is enabled.
@@ -243,7 +242,7 @@ Partial Public Class ADForm1
                             de.CommitChanges()
                         End If
                     Catch ex As Exception
-
+                        MsgBox(ListView3.Items(index).Text & ": " & ex.Message, MsgBoxStyle.Critical)
                     End Try
                 Next
                 ClearList(ListView3)

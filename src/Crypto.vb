@@ -55,10 +55,13 @@ Public Class CryptoFactory
             'Retrieve the SID
             Dim objSidValue As Byte() = CType(mySearchResult.Properties("objectSid")(0), Byte())
             Dim objSid As New System.Security.Principal.SecurityIdentifier(objSidValue, 0)
+            mySearcher.Dispose()
+            parentEntry.Dispose()
 
             Return objSid.Value
         Catch ex As Exception
-            Return MsgBox("Unable to retrieve encryption key.")
+            ' No key is made without the SID: the caller tells the user.
+            Throw New Exception("Unable to retrieve encryption key.", ex)
         End Try
     End Function
 

@@ -39,6 +39,15 @@ Public Class ResetAndPrintTests
             session.Answer(Sub() form.Button5.PerformClick(), "Yes")
             Assert.Equal("Welcome!2026c|0", session.Attr("CN=Smith LtCol Jane," & Session.Alpha, "unicodePwd") & "|" & session.Attr("CN=Smith LtCol Jane," & Session.Alpha, "pwdLastSet"))
             Assert.Equal(2, Session.Records.Length)
+
+            ' Without the group whose SID makes the key, no record is written and the reset says so.
+            File.WriteAllText(session.Directory, File.ReadAllText(session.Directory).Replace("sAMAccountName: Domain Admins", "sAMAccountName: Admins"))
+            form.Button6.PerformClick()
+            form.ListView3.Items(0).Checked = True
+            form.CheckBox1.Checked = True
+            session.Answer(Sub() form.Button5.PerformClick(), "Yes", "OK")
+            Assert.Equal("Smith LtCol Jane: Unable to retrieve encryption key.", session.Shown.Last)
+            Assert.Equal(2, Session.Records.Length)
         End Using
     End Sub
 
