@@ -145,11 +145,12 @@ Partial Public Class ADForm1
                 Else
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & "Currently Selected:" & vbNewLine & Label15.Text, MsgBoxStyle.Critical)
                 End If
-            End If
-            If ex.Message.Contains("to type 'Integer' is not valid.") Then
+            ElseIf ex.Message.Contains("to type 'Integer' is not valid.") Then
                 MsgBox("The minimum and maximum password length are out of range, minimum length is greater than maximum, or minimum and maximum are not integers" & vbNewLine & " Max is 40, defaults are set", MsgBoxStyle.Information)
                 My.Settings.MinPassword = 14
                 My.Settings.MaxPassword = 16
+            Else
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
         End Try
     End Sub

@@ -320,7 +320,10 @@ Partial Public Class ADForm1
                 Else
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & "Currently Selected:" & vbNewLine & Label15.Text, MsgBoxStyle.Critical)
                 End If
+            Else
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
+            SetButtons(True)
         End Try
     End Sub
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
@@ -393,6 +396,8 @@ Partial Public Class ADForm1
                 Else
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & "Currently Selected:" & vbNewLine & Label15.Text, MsgBoxStyle.Critical)
                 End If
+            Else
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
         End Try
 
@@ -421,6 +426,8 @@ exitsub:
                 Else
                     MsgBox("Select a valid class Organizational-Unit, Container, or Domain-DNS" & vbNewLine & vbNewLine & "Currently Selected:" & vbNewLine & Label15.Text, MsgBoxStyle.Critical)
                 End If
+            Else
+                MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
         End Try
 getout:

@@ -14,6 +14,12 @@ Public Class ResetAndPrintTests
             form.txtFindR.Text = "Doe"
             form.Button6.PerformClick()
             Assert.Equal("Objects Found: 2", form.lblcount1.Text)
+            ' A search that the server does not answer says so and gives the buttons back.
+            File.Move(session.Directory, session.Directory & ".away")
+            session.Answer(Sub() form.Button6.PerformClick(), "OK")
+            File.Move(session.Directory & ".away", session.Directory)
+            Assert.Equal("The server is not operational.", session.Shown.Last)
+            Assert.True(form.Button6.Enabled)
             session.Answer(Sub() form.Button5.PerformClick(), "OK")
             Assert.Equal("No item(s) have been selected", session.Shown.Last)
 
