@@ -8,6 +8,8 @@ Public Class ADForm4
         txtMax.Text = My.Settings.MaxPassword
         txtMin.Text = My.Settings.MinPassword
         txtDisplayN.Text = My.Settings.DisplayName
+        ' The box itself is set from My.Settings.Checked when ADForm1 loads.
+        TextBox1.Text = My.Settings.SinglePassword
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -154,6 +156,7 @@ Public Class ADForm4
             ' Only the first line is read, as the CSV header.
             Dim streamR As New System.IO.StreamReader(OFD1.FileName)
             Dim getCols As String = streamR.ReadLine
+            streamR.Close()
             displayN = txtDisplayN.Text.Split(",")
             userN = getCols.Split(",")
             Dim i As Integer = -1

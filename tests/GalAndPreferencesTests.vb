@@ -28,7 +28,9 @@ Public Class GalAndPreferencesTests
         Using session As New Session()
             Dim form As ADForm1 = session.Form
             Dim preferences As ADForm4 = Global.ADPG.My.MyProject.Forms.ADForm4
-            ' Unchanged, OK just closes; changed, it asks to save.
+            ' Unchanged, OK just closes, with a single password kept while its box is unchecked;
+            ' changed, it asks to save.
+            settings.SinglePassword = "Kept!2026"
             session.Answer(Sub() form.PreferencesToolStripMenuItem1.PerformClick(), New Action(Of Form)(Sub(dialog) preferences.Button1.PerformClick()))
             Assert.Equal(1, session.Shown.Count)
             session.Answer(Sub() form.PreferencesToolStripMenuItem1.PerformClick(),
@@ -48,7 +50,7 @@ Public Class GalAndPreferencesTests
             Assert.Equal("Do you want to save these settings?", session.Shown.Last)
             Try
                 settings.Reload()
-                Assert.Equal("8|8", settings.MinPassword & "|" & settings.MaxPassword)
+                Assert.Equal("8|8|Kept!2026", settings.MinPassword & "|" & settings.MaxPassword & "|" & settings.SinglePassword)
                 session.SelectNode(Session.Bravo)
                 session.Type("Pat", "", "Lee", "", "")
                 session.Answer(Sub() form.Button2.PerformClick(), "OK")
