@@ -223,6 +223,7 @@ Partial Public Class ADForm1
         lblcount2.Text = "Objects Found: " & count
         deSearch.Dispose()
         results.Dispose()
+        ldapEntry.Dispose()
         SetButtons(True)
     End Sub
     Function GetInt64FromLargeInteger(ByVal largeInteger As Object) As Int64

@@ -19,6 +19,7 @@ Partial Public Class ADForm1
         Catch ex As Exception
 
         End Try
+        objADAM.Dispose()
     End Sub
 
 
@@ -89,6 +90,10 @@ Partial Public Class ADForm1
                             CreateMailBoxsToolStripMenuItem.Checked = False
                             MsgBox("There are currently no mailbox database(s) in your domain.", MsgBoxStyle.Information)
                         End If
+                        src.Dispose()
+                        ds.Dispose()
+                        base.Dispose()
+                        de.Dispose()
 
 
                     Catch ex As Exception
@@ -151,9 +156,9 @@ Partial Public Class ADForm1
 
     Private Sub MassFind(ByVal username As String)
         Dim dirsearch As New DirectorySearcher(New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure))
-        ' Matches any user whose displayName contains the text. An empty search instead lists
-        ' every user under the selected node.
-        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(displayName=*" & username & "*))")
+        ' Matches any user whose displayName contains the text, its filter characters escaped. An
+        ' empty search instead lists every user under the selected node.
+        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(displayName=*" & Replace(Replace(Replace(Replace(username, "\", "\5c"), "*", "\2a"), "(", "\28"), ")", "\29") & "*))")
         If username = "" Then
             dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user))")
         End If
@@ -171,9 +176,9 @@ Partial Public Class ADForm1
                 Try
                     Dim listitem1 As ListViewItem = ListView3.Items.Add(ent.Properties("displayName")(0))
                     Try
-                        ' If the entry has no admincount value, indexing it throws and the item is
-                        ' marked "No".
-                        If ent.Properties("admincount")(0) = 1 Then listitem1.SubItems.Add("Yes")
+                        ' An admincount other than 1 is "No"; with no admincount value, indexing it
+                        ' throws and the item is marked "No" too.
+                        If ent.Properties("admincount")(0) = 1 Then listitem1.SubItems.Add("Yes") Else listitem1.SubItems.Add("No")
                     Catch ex As Exception
                         listitem1.SubItems.Add("No")
                     End Try

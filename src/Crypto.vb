@@ -122,13 +122,16 @@ Public Class Rijndael
 
             Dim rijndaelAlg As New RijndaelManaged
             ' Create an instance of the decryption stream
-            Dim decryptStream As New CryptoStream(ms, rijndaelAlg.CreateDecryptor(_key, _iv), CryptoStreamMode.Read)
+            Using decryptor As ICryptoTransform = rijndaelAlg.CreateDecryptor(_key, _iv)
+                Dim decryptStream As New CryptoStream(ms, decryptor, CryptoStreamMode.Read)
 
-            ' get a reader for the decrypted data stream
-            Dim reader As New StreamReader(decryptStream)
+                ' get a reader for the decrypted data stream; closing it closes the streams
+                Using reader As New StreamReader(decryptStream)
 
-            ' return cleartext
-            Return (reader.ReadToEnd)
+                    ' return cleartext
+                    Return (reader.ReadToEnd)
+                End Using
+            End Using
 
         Catch e As Exception
             Throw e
