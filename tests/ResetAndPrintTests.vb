@@ -86,7 +86,9 @@ Public Class ResetAndPrintTests
             form.CheckBox2.Checked = True
             Assert.Equal("514", session.Attr(Richard, "userAccountControl"))
             ' Printing needs a default printer (see the README).
+            Dim told As Integer = session.Shown.Count
             session.Answer(Sub() form.Button1.PerformClick())
+            Assert.Empty(session.Shown.Skip(told))
             Assert.Equal("512", session.Attr(Richard, "userAccountControl"))
             Assert.Equal({form.Encrypt("richard.doe")}, Session.Records)
             Assert.False(form.ListView2.Items(0).Checked)
