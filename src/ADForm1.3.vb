@@ -178,13 +178,17 @@ Partial Public Class ADForm1
     Private Sub txtULN_TextChanged(sender As Object, e As EventArgs) Handles txtULN.TextChanged
         txtPULN.Text = txtULN.Text
     End Sub
+    ' The text with the LDAP filter characters \ * ( ) escaped, to match them as they are.
+    Private Function EscapeFilter(ByVal text As String) As String
+        Return Replace(Replace(Replace(Replace(text, "\", "\5c"), "*", "\2a"), "(", "\28"), ")", "\29")
+    End Function
     Private Sub getuserinfo(ByVal search As String, ByVal ldap As String, ByVal username As String, ByVal password As String)
         Dim ldapEntry As DirectoryEntry = New DirectoryEntry(ldap, username, password, AuthenticationTypes.Secure)
         Dim deSearch = New DirectorySearcher(ldapEntry)
         Dim results As SearchResultCollection
         results = deSearch.FindAll
         Dim count As Integer = 0
-        deSearch.Filter = "(&(objectCategory=person)(objectClass=user)(displayName=*" & Replace(Replace(Replace(Replace(search, "\", "\5c"), "*", "\2a"), "(", "\28"), ")", "\29") & "*))"
+        deSearch.Filter = "(&(objectCategory=person)(objectClass=user)(displayName=*" & EscapeFilter(search) & "*))"
         If search = "" Then deSearch.Filter = "(&(objectCategory=person)(objectClass=user))"
         deSearch.PropertiesToLoad.Add("pwdLastSet")
         deSearch.PropertiesToLoad.Add("sAMAccountName")

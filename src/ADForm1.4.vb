@@ -158,7 +158,7 @@ Partial Public Class ADForm1
         Dim dirsearch As New DirectorySearcher(New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure))
         ' Matches any user whose displayName contains the text, its filter characters escaped. An
         ' empty search instead lists every user under the selected node.
-        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(displayName=*" & Replace(Replace(Replace(Replace(username, "\", "\5c"), "*", "\2a"), "(", "\28"), ")", "\29") & "*))")
+        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(displayName=*" & EscapeFilter(username) & "*))")
         If username = "" Then
             dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user))")
         End If
