@@ -54,7 +54,7 @@ Partial Public Class ADForm1
             LogOnToolStripMenuItem.Text = "Log On "
         End If
     End Sub
-    Private Sub CreateMailBoxsToolStripMenuItem_CheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateMailBoxsToolStripMenuItem.CheckedChanged
+    Private Sub CreateMailBoxsToolStripMenuItem_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateMailBoxsToolStripMenuItem.CheckedChanged
         If CreateMailBoxsToolStripMenuItem.Checked = True Then
             If MsgBox("This is only supported by Exchange 2003, are you sure you want to use it?" & vbNewLine & "Exchange 2010 is coming soon.", MsgBoxStyle.YesNo, "Are you sure?") = vbYes Then
                 With cbMailStore
@@ -343,7 +343,7 @@ Partial Public Class ADForm1
         SetButtons(True)
     End Sub
 
-    Private Sub PreferencesToolStripMenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesToolStripMenuItem1.Click
+    Private Sub PreferencesToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesToolStripMenuItem1.Click
         ADForm4.ShowDialog()
     End Sub
 
@@ -375,7 +375,7 @@ Partial Public Class ADForm1
     End Function
 
 
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindU.Click
+    Private Sub btnFindU_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFindU.Click
         SetButtons(False)
         Try
 

@@ -74,7 +74,7 @@ Partial Public Class ADForm1
         names = My.User.Name.Split("\")
         txt9.Text = names(0) & "\"
     End Sub
-    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles txtFN.TextChanged
+    Private Sub txtFN_TextChanged(sender As Object, e As EventArgs) Handles txtFN.TextChanged
         txtULN.Text = (txtFN.Text & "." & txtLN.Text).ToLower
         txtPULN.Text = (txtFN.Text & "." & txtLN.Text).ToLower
         txtDN.Text = txtLN.Text & " " & txtR.Text & " " & txtFN.Text & " " & txtI.Text & " " & txtB.Text
@@ -154,24 +154,24 @@ Partial Public Class ADForm1
             End If
         End Try
     End Sub
-    Private Sub TabPage1_Click(sender As Object, e As EventArgs) Handles TabPage1.Enter
+    Private Sub TabPage1_Enter(sender As Object, e As EventArgs) Handles TabPage1.Enter
         AcceptButton = btnStart
         Button3_Click(sender, e)
         CreateMailBoxsToolStripMenuItem.Enabled = True
         EnableAToolStripMenuItem.Enabled = True
         btnLF.Visible = True
     End Sub
-    Private Sub TabPage2_Click(sender As Object, e As EventArgs) Handles TabPage2.Enter
+    Private Sub TabPage2_Enter(sender As Object, e As EventArgs) Handles TabPage2.Enter
         txtFN.Focus()
         CreateMailBoxsToolStripMenuItem.Enabled = True
         EnableAToolStripMenuItem.Enabled = True
         AcceptButton = Button2
     End Sub
-    Private Sub TabPage4_Click(sender As Object, e As EventArgs) Handles TabPage4.Enter
+    Private Sub TabPage4_Enter(sender As Object, e As EventArgs) Handles TabPage4.Enter
         txtFindR.Focus()
         AcceptButton = Button6
     End Sub
-    Private Sub TabPage5_Click(sender As Object, e As EventArgs) Handles TabPage5.Enter
+    Private Sub TabPage5_Enter(sender As Object, e As EventArgs) Handles TabPage5.Enter
         txtSearch.Focus()
         AcceptButton = btnFindU
     End Sub
@@ -278,7 +278,7 @@ Partial Public Class ADForm1
 
     Private WithEvents printButton As Button
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim itmcheck As ListView.CheckedIndexCollection = ListView2.CheckedIndices
         Dim searchDE As SearchResult
         If Not itmcheck.Count > 0 Then

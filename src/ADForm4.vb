@@ -88,7 +88,7 @@ Public Class ADForm4
     End Sub
 
     'Input validation section
-    Private Sub txtNC_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNC.KeyPress
+    Private Sub txtNC_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNC.KeyPress
         ' Control characters are let through so Backspace and clipboard shortcuts still work. Only
         ' typed keys are filtered here, so pasted text is not checked. Char.IsNumber also accepts
         ' non-ASCII numerals, not only 0-9.
@@ -99,7 +99,7 @@ Public Class ADForm4
         If number = False And control = False Then e.Handled = True
     End Sub
 
-    Private Sub txtLC_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLC.KeyPress
+    Private Sub txtLC_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLC.KeyPress
         Dim lower As Boolean
         Dim control As Boolean
         lower = Char.IsLower(e.KeyChar)
@@ -107,7 +107,7 @@ Public Class ADForm4
         If lower = False And control = False Then e.Handled = True
     End Sub
 
-    Private Sub txtUC_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUC.KeyPress
+    Private Sub txtUC_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUC.KeyPress
         Dim upper As Boolean
         Dim control As Boolean
         upper = Char.IsUpper(e.KeyChar)
@@ -118,7 +118,7 @@ Public Class ADForm4
     ''' <summary>
     ''' Separators include the space, so spaces can be entered as symbol characters.
     ''' </summary>
-    Private Sub txtSC_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSC.KeyPress
+    Private Sub txtSC_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSC.KeyPress
         Dim symbol As Boolean
         Dim seperator As Boolean
         Dim control As Boolean
@@ -130,7 +130,7 @@ Public Class ADForm4
         If symbol = False And control = False And seperator = False And punctuation = False Then e.Handled = True
     End Sub
 
-    Private Sub txtMin_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMin.KeyPress
+    Private Sub txtMin_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMin.KeyPress
         If txtMin.Text Is Nothing Then txtMin.Text = 0
         Dim number As Boolean
         Dim control As Boolean
@@ -139,7 +139,7 @@ Public Class ADForm4
         If number = False And control = False Then e.Handled = True
     End Sub
 
-    Private Sub txtMax_TextChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMax.KeyPress
+    Private Sub txtMax_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtMax.KeyPress
         If txtMax.Text Is Nothing Then txtMax.Text = 0
         Dim number As Boolean
         Dim control As Boolean
@@ -176,7 +176,7 @@ Public Class ADForm4
         If checkD > Nothing Then MsgBox(checkD)
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim OKASP As Boolean
         ' Cleared so an earlier selection is not reused if the dialog returns without a new file.
         OFD1.FileName = ""
