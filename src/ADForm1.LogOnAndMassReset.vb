@@ -6,20 +6,20 @@ Partial Public Class ADForm1
 
     Private Sub AdTV1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles AdTV1.AfterSelect
         Dim objectclass() As String
-        Dim Name() As String
+        Dim names() As String
         ' Binds with the credentials entered on ADForm3. If reading the node fails, the label
         ' keeps its previous text.
-        Dim objADAM As New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure)
+        Dim node As New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure)
         Try
-            Dim eName As String = objADAM.Properties("distinguishedName").Value
-            Dim eClass As String = objADAM.Properties("objectCategory").Value
-            Name = eName.Split(CChar(","))
-            objectclass = eClass.Split(CChar(","))
-            Label15.Text = "Class: " & (objectclass(0).Substring(CInt(objectclass.Length = 0))) & ", Display Name: " & (Name(0).Substring(CInt(objectclass.Length = 0)))
+            Dim eName As String = node.Properties("distinguishedName").Value
+            Dim eClass As String = node.Properties("objectCategory").Value
+            names = eName.Split(","c)
+            objectclass = eClass.Split(","c)
+            Label15.Text = "Class: " & objectclass(0) & ", Display Name: " & names(0)
         Catch ex As Exception
 
         End Try
-        objADAM.Dispose()
+        node.Dispose()
     End Sub
 
 
@@ -126,7 +126,7 @@ Partial Public Class ADForm1
                 For Each strfile As String In Directory.GetFiles(StartupPath & "\database")
                     Try
                         Dim myfile As New FileInfo(strfile)
-                        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(sAMAccountName=" & Encrypt(myfile.Name) & "))")
+                        dirsearch.Filter = "(&(objectCategory=person)(objectClass=user)(sAMAccountName=" & Encrypt(myfile.Name) & "))"
                         dirsearch.PropertiesToLoad.Add("pwdLastSet")
                         Dim resultscol As SearchResultCollection = dirsearch.FindAll
                         If resultscol.Count > 0 Then
@@ -137,7 +137,7 @@ Partial Public Class ADForm1
                                 ' epoch. The record is kept only while the user still has to
                                 ' change the temporary password; once they have changed it, the
                                 ' file is deleted.
-                                If Not Convert.ToDateTime(lastset) = "1/1/1601" Then File.Delete(strfile)
+                                If Not lastset = "1/1/1601" Then File.Delete(strfile)
                             Next
                         Else : File.Delete(strfile)
                         End If
@@ -158,9 +158,9 @@ Partial Public Class ADForm1
         Dim dirsearch As New DirectorySearcher(New DirectoryEntry("LDAP://" & AdTV1.SelectedNode.DistinguishedName, ADForm3.txtUsername.Text, ADForm3.txtPassword.Text, AuthenticationTypes.Secure))
         ' Matches any user whose displayName contains the text, its filter characters escaped. An
         ' empty search instead lists every user under the selected node.
-        dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user)(displayName=*" & EscapeFilter(username) & "*))")
+        dirsearch.Filter = "(&(objectCategory=person)(objectClass=user)(displayName=*" & EscapeFilter(username) & "*))"
         If username = "" Then
-            dirsearch.Filter = ("(&(objectCategory=person)(objectClass=user))")
+            dirsearch.Filter = "(&(objectCategory=person)(objectClass=user))"
         End If
         dirsearch.SearchScope = SearchScope.Subtree
         ' Any nonzero PageSize turns on paged searching, so results beyond the server's size limit
@@ -229,7 +229,7 @@ Partial Public Class ADForm1
                             ' The comment is committed on its own, before the unlock and reset
                             ' values are staged, so it is saved even if the password call below
                             ' throws.
-                            de.Properties("comment").Value = ("Automated By Cpl Belvovo's ADPG")
+                            de.Properties("comment").Value = "Automated By Cpl Belvovo's ADPG"
                             de.CommitChanges()
                             ' lockoutTime 0 unlocks the account. pwdLastSet 0 forces a password
                             ' change at next logon. Both are only staged here and are written by
@@ -241,7 +241,7 @@ Partial Public Class ADForm1
                             ' With CheckBox1 unchecked the account is only unlocked and flagged
                             ' for change: no password is set and no record file is written.
                             If CheckBox1.Checked = True Then
-                                de.Invoke(("SetPassword"), New Object() {password})
+                                de.Invoke("SetPassword", New Object() {password})
                                 WriteRecord(username, password)
                             End If
                             de.CommitChanges()
@@ -267,7 +267,7 @@ Partial Public Class ADForm1
     ' and SpeedAdd alike.
     Private Sub WriteRecord(ByVal username As String, ByVal password As String)
         Dim cryptoFact As New CryptoFactory()
-        Dim m_obj As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
+        Dim cryptographer As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
         ' AppendText would add to an older record, so the old file is
         ' removed first and the record keeps only the latest password.
         If File.Exists(StartupPath & "\database\" & Encrypt(username)) = True Then
@@ -276,11 +276,11 @@ Partial Public Class ADForm1
         Dim sw As TextWriter = File.AppendText(StartupPath & "\database\" & Encrypt(username))
         ' decrypt reads one encrypted value per line, so every record line
         ' is encrypted and written on its own.
-        sw.WriteLine(m_obj.Encrypt("************************************************************"))
-        sw.WriteLine(m_obj.Encrypt(("Username: " & username & vbNewLine & "Password: " & password)))
-        sw.WriteLine(m_obj.Encrypt("*Email: " & username & ADForm4.cbUPN.Text))
-        sw.WriteLine(m_obj.Encrypt(vbNewLine & vbNewLine & vbNewLine & "The password is a temporary logon password and you will be asked" & vbNewLine & "to change upon initial logon."))
-        sw.WriteLine(m_obj.Encrypt("*Your email could be different based on exchange policies."))
+        sw.WriteLine(cryptographer.Encrypt("************************************************************"))
+        sw.WriteLine(cryptographer.Encrypt("Username: " & username & vbNewLine & "Password: " & password))
+        sw.WriteLine(cryptographer.Encrypt("*Email: " & username & ADForm4.cbUPN.Text))
+        sw.WriteLine(cryptographer.Encrypt(vbNewLine & vbNewLine & vbNewLine & "The password is a temporary logon password and you will be asked" & vbNewLine & "to change upon initial logon."))
+        sw.WriteLine(cryptographer.Encrypt("*Your email could be different based on exchange policies."))
         sw.Flush()
         sw.Close()
     End Sub
@@ -349,14 +349,14 @@ Partial Public Class ADForm1
 
     Public Function decrypt(ByVal Filename As String) As String
         Dim cryptoFact As New CryptoFactory()
-        Dim m_obj As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
+        Dim cryptographer As ICrypto = cryptoFact.MakeCryptographer("Rijndael")
         ' Writes the plaintext next to the input as Filename & ".decrypt" and returns that path.
         ' The form title and a footer are appended after the record.
         Dim reader As StreamReader = New StreamReader(Filename)
         Dim writer As StreamWriter = New StreamWriter(Filename & ".decrypt")
         Try
             While reader.Peek >= 0
-                writer.WriteLine(m_obj.Decrypt(reader.ReadLine))
+                writer.WriteLine(cryptographer.Decrypt(reader.ReadLine))
             End While
             writer.WriteLine(vbNewLine & vbNewLine & vbNewLine & vbNewLine & Me.Text)
             writer.WriteLine("Automated By Cpl Belvovo's ADPG")

@@ -99,11 +99,8 @@ Partial Public Class ADForm1
     End Sub
     Private Sub txtPULN_TextChanged(sender As Object, e As EventArgs) Handles txtPULN.TextChanged
         lbl20.Visible = False
-        Dim str As String = txtPULN.Text
-        Dim nStr As String
         If txtPULN.Text.Length > 20 Then
-            nStr = str.Substring(0, 20)
-            txtPULN.Text = nStr
+            txtPULN.Text = txtPULN.Text.Substring(0, 20)
             lbl20.Visible = True
         End If
     End Sub
@@ -186,7 +183,6 @@ Partial Public Class ADForm1
         Dim ldapEntry As DirectoryEntry = New DirectoryEntry(ldap, username, password, AuthenticationTypes.Secure)
         Dim deSearch = New DirectorySearcher(ldapEntry)
         Dim results As SearchResultCollection
-        results = deSearch.FindAll
         Dim count As Integer = 0
         deSearch.Filter = "(&(objectCategory=person)(objectClass=user)(displayName=*" & EscapeFilter(search) & "*))"
         If search = "" Then deSearch.Filter = "(&(objectCategory=person)(objectClass=user))"
@@ -201,11 +197,8 @@ Partial Public Class ADForm1
             Dim oResult As SearchResult
             For Each oResult In results
                 Try
-                    Dim lastPwdChangeValue As New Object
-                    Dim lastPwdChange As DateTime
-                    lastPwdChangeValue = oResult.GetDirectoryEntry.Properties("pwdLastSet").Value
-                    lastPwdChange = DateTime.FromFileTimeUtc(GetInt64FromLargeInteger(lastPwdChangeValue))
-                    If (System.IO.File.Exists(StartupPath & "\database\" & Encrypt(oResult.Properties("sAMAccountName")(0)))) And Convert.ToDateTime(lastPwdChange) = "1/1/1601" Then
+                    Dim lastPwdChange As DateTime = DateTime.FromFileTimeUtc(GetInt64FromLargeInteger(oResult.GetDirectoryEntry.Properties("pwdLastSet").Value))
+                    If System.IO.File.Exists(StartupPath & "\database\" & Encrypt(oResult.Properties("sAMAccountName")(0))) And lastPwdChange = "1/1/1601" Then
                         count = count + 1
                         Dim itm As ListViewItem = ListView2.Items.Add(oResult.Properties("displayName")(0))
                         If oResult.GetDirectoryEntry.Properties("description").Value > Nothing Then
@@ -236,8 +229,7 @@ Partial Public Class ADForm1
         LargeInt = largeInteger
         System.BitConverter.GetBytes(LargeInt.LowPart).CopyTo(Bytes, 0)
         System.BitConverter.GetBytes(LargeInt.HighPart).CopyTo(Bytes, 4)
-        Dim int As Int64 = System.BitConverter.ToInt64(Bytes, 0)
-        Return int
+        Return System.BitConverter.ToInt64(Bytes, 0)
     End Function
     Public Sub BadLogonInfo(sender As Object, e As AdTreeViewExceptionEventArgs) Handles AdTV1.ExceptionThrown
         AdTV1.Visible = False

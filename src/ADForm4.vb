@@ -177,15 +177,13 @@ Public Class ADForm4
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim OKASP As Boolean
         ' Cleared so an earlier selection is not reused if the dialog returns without a new file.
         OFD1.FileName = ""
         OFD1.Filter = "Comma Separated Value File (*.csv)|*.csv"
         OFD1.Title = "Open Log File"
-        OKASP = OFD1.ShowDialog
 
         ' display() opens OFD1.FileName itself, so the file must exist first.
-        If OKASP = True AndAlso IO.File.Exists(OFD1.FileName) Then
+        If OFD1.ShowDialog = DialogResult.OK AndAlso IO.File.Exists(OFD1.FileName) Then
             display()
         End If
         OFD1.Dispose()

@@ -1,8 +1,8 @@
 Public Class Ranks
 
-    Public Shared Function Rank(ByVal Ran As String)
+    Public Shared Function Rank(ByVal text As String) As String
 
-        Select Case Ran
+        Select Case text
             Case Is = "PVT"
                 Return "PVT"
             Case Is = "PFC"
@@ -64,7 +64,7 @@ Public Class Ranks
             Case Is = "CDR"
                 Return "CDR"
             Case Else
-                Return StrConv(Ran, VbStrConv.ProperCase)
+                Return StrConv(text, VbStrConv.ProperCase)
         End Select
     End Function
 End Class
